@@ -26,6 +26,13 @@ Public Partial Class MainPage
 		Button_Click(sender, e)
 	End Sub
 
+	Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
+		' ComboBox1 picks the viewer's interface culture, ComboBox2 the report's formats.
+		System.Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(CType(ComboBox1.SelectedItem, ComboBoxItem).Content.ToString())
+		System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(CType(ComboBox2.SelectedItem, ComboBoxItem).Content.ToString())
+		reportViewer.RenderDocument()
+	End Sub
+
 	'''<summary>
 	'''InitializeComponent 
 	'''</summary>
