@@ -45,7 +45,7 @@ Public Class App
 			Dim errorMsg As String = e.ExceptionObject.Message + e.ExceptionObject.StackTrace
 			' Double quotes become apostrophes and CRLF pairs become a literal \n, so the text
 			' fits inside the double-quoted JavaScript string passed to Eval.
-			errorMsg = errorMsg.Replace(""""c, "'"c).Replace(Chr(13) & Chr(10), "\n")
+			errorMsg = errorMsg.Replace(""""c, "'"c).Replace(vbCrLf, "\n")
 
 			System.Windows.Browser.HtmlPage.Window.Eval("throw new Error(""Unhandled Error in Silverlight Application " + errorMsg + """);")
 		Catch
